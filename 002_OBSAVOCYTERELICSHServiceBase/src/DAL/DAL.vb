@@ -53,7 +53,7 @@ Public Class GoodsMovement
         '
         'SqlConn
         '
-        Me.SqlConn.ConnectionString = "Data Source=203.0.113.10;Initial Catalog=CYTERELConsoh_Dev;Persist Security Info=True;User ID=sa;Password=<password>"
+        Me.SqlConn.ConnectionString = Global.OBSAVO.CYTEREL.ICSH.ServiceBase.My.MySettings.Default.TierConnectionString
     End Sub
 #Region "Method"
     ''' <summary>
@@ -185,7 +185,7 @@ Public Class GetStockDAL
         '
         'SqlConn
         '
-        Me.SqlConn.ConnectionString = "Data Source=203.0.113.10;Initial Catalog=CYTERELConsoh_Dev;Persist Security Info=True;User ID=sa;Password=<password>"
+        Me.SqlConn.ConnectionString = Global.OBSAVO.CYTEREL.ICSH.ServiceBase.My.MySettings.Default.TierConnectionString
     End Sub
 
     Public Function InsertGetStockLog(ByVal reqStockEnt As Entities.RequestStockEntity) As Boolean
