@@ -210,7 +210,7 @@ Public Class GTBLL
             ValidateRequestGoodsMovement(reqMovementEnt, GoodsMovementType.GoodsTransferStockURToBlock)
 
 
-            objSAPService.Url = "http://203.0.113.6/WSIGT/SAPService.asmx"
+            objSAPService.Url = Setting.WSSetting.GetWSGTProcess()
 
 
             'Execute goods movement
