@@ -81,10 +81,6 @@ Module SAPService
     ''' </summary>
     Public Function PostGoodsMovement(ByVal reqPostEnt As RequestGoodsMovementEntity) As ResponseGoodsMovementEntity
         Dim response As New ResponseGoodsMovementEntity
-        If Not Moves.ContainsKey(reqPostEnt.MovementType & "") Then
-            response.MessageDescription = "Movement type " & reqPostEnt.MovementType & " is not supported"
-            Return response
-        End If
         Dim move As Integer() = Moves(reqPostEnt.MovementType)
 
         ' The posting works on copies, kept only when every item has gone through.
