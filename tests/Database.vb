@@ -6,7 +6,7 @@ Imports System.Data.SqlClient
 ''' </summary>
 Module Database
 
-    Public Const ConnectionString As String = "Data Source=(local);Initial Catalog=NPICONSOHDB;User ID=sa;Password=<password>"
+    Public Const ConnectionString As String = "Data Source=(local);Initial Catalog=NPICONSOHDB"
 
     ''' <summary>
     ''' Runs sql with the values as @p0, @p1, ... and returns what it selects.

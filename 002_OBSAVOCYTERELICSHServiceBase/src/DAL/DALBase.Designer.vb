@@ -55,8 +55,7 @@ Partial Class DALBase
         '
         'SqlConn
         '
-        Me.SqlConn.ConnectionString = "Data Source=(local);Initial Catalog=NPICONSOHDB;Persist Security Info=True;User " & _
-            "ID=sa;Password=<password>"
+        Me.SqlConn.ConnectionString = Global.OBSAVO.CYTEREL.ICSH.ServiceBase.My.MySettings.Default.TierConnectionString
         Me.SqlConn.FireInfoMessageEventOnUserErrors = False
         '
         'sqInsertInterfaceLog

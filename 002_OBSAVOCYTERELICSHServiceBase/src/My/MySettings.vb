@@ -15,12 +15,12 @@ Namespace My
 
         ''' <summary>
         ''' The interface-log database that both DALBase constructors connect to. The setting is
-        ''' application-scoped, so a calling program sets it in its own config file.
+        ''' application-scoped, so a calling program sets it, with its login, in its own config file.
         ''' </summary>
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.ConnectionString),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("Data Source=(local);Initial Catalog=NPICONSOHDB;Persist Security Info=True;User ID=sa;Password=<password>")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("Data Source=(local);Initial Catalog=NPICONSOHDB;Persist Security Info=True")>  _
         Public ReadOnly Property TierConnectionString() As String
             Get
                 Return CType(Me("TierConnectionString"),String)
