@@ -48,7 +48,8 @@ Partial Public Class DALBase
     End Sub
 
     Protected Friend Sub RollbackTransaction()
-        If Not sqlTran Is Nothing Then
+        ' A transaction that an earlier call committed or rolled back has no Connection left.
+        If Not sqlTran Is Nothing AndAlso Not sqlTran.Connection Is Nothing Then
             sqlTran.Rollback()
         End If
     End Sub
