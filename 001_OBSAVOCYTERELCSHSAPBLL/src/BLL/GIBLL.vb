@@ -30,14 +30,14 @@ Namespace BLL
         End Property
 
         ''' <summary>
-        ''' The literal interface name here must match the one GoodsIssueInternalUseByIO validates
-        ''' against, or the request fails with HEADERERROR03.
+        ''' The interface name here must match the one GoodsIssueInternalUseByIO validates against,
+        ''' or the request fails with HEADERERROR03.
         ''' </summary>
         Public Function GetProcessIDForGIssueInternalUseByIO(ByVal userName As String) As RecordHeaderEntity
             Dim dal As New DAL.GoodsMovement()
             ' Call for generate new processID
             ' Keep ProcessID and UpdateDateTime to 
-            Dim recHeader As RecordHeaderEntity = GetProcessIDGoodMovement(userName, "GoodsIssueInternalUseByIO")
+            Dim recHeader As RecordHeaderEntity = GetProcessIDGoodMovement(userName, GoodsMovementType.GoodsIssueInternalUseByIO)
             Return recHeader
         End Function
 
@@ -52,7 +52,7 @@ Namespace BLL
                 reqMovementEnt.MovementType = "261"
                 reqMovementEnt.GMCode = Me.GMCode
                 Me.SetDefaultValueGI(reqMovementEnt)
-                Me.ValidateRequestGoodsMovement(reqMovementEnt, "GoodsIssueInternalUseByIO")
+                Me.ValidateRequestGoodsMovement(reqMovementEnt, GoodsMovementType.GoodsIssueInternalUseByIO)
                 ws.Url = Setting.WSSetting.GetWSGIProcess()
                 Dim resMovementEnt As ResponseGoodsMovementEntity = Me.BaseGoodsMovement(reqMovementEnt, ws)
                 Return resMovementEnt
@@ -70,7 +70,7 @@ Namespace BLL
             Dim dal As New DAL.GoodsMovement()
             ' Call for generate new processID
             ' Keep ProcessID and UpdateDateTime to 
-            Dim recHeader As RecordHeaderEntity = GetProcessIDGoodMovement(userName, "GoodsIssueInternalUseByCostCenter")
+            Dim recHeader As RecordHeaderEntity = GetProcessIDGoodMovement(userName, GoodsMovementType.GoodsIssueInternalUseByCostCenter)
             Return recHeader
         End Function
 
@@ -80,7 +80,7 @@ Namespace BLL
                 reqMovementEnt.MovementType = "201"
                 reqMovementEnt.GMCode = Me.GMCode
                 Me.SetDefaultValueGI(reqMovementEnt)
-                Me.ValidateRequestGoodsMovement(reqMovementEnt, "GoodsIssueInternalUseByCostCenter")
+                Me.ValidateRequestGoodsMovement(reqMovementEnt, GoodsMovementType.GoodsIssueInternalUseByCostCenter)
                 ws.Url = Setting.WSSetting.GetWSGIProcess()
                 Dim resMovementEnt As ResponseGoodsMovementEntity = Me.BaseGoodsMovement(reqMovementEnt, ws)
                 Return resMovementEnt

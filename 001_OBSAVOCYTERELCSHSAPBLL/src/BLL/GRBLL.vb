@@ -35,7 +35,7 @@ Namespace BLL
             Dim dal As New DAL.GoodsMovement()
             ' Call for generate new processID
             ' Keep ProcessID and UpdateDateTime to 
-            Dim recHeader As RecordHeaderEntity = GetProcessIDGoodMovement(userName, "GoodsReceiveFromProduction")
+            Dim recHeader As RecordHeaderEntity = GetProcessIDGoodMovement(userName, GoodsMovementType.GoodsReceiveFromProduction)
             Return recHeader
         End Function
 
@@ -48,7 +48,7 @@ Namespace BLL
                 reqMovementEnt.MovementType = "521"
                 reqMovementEnt.GMCode = Me.GMCode
                 Me.SetDefaultValueGI(reqMovementEnt)
-                Me.ValidateRequestGoodsMovement(reqMovementEnt, "GoodsReceiveFromProduction")
+                Me.ValidateRequestGoodsMovement(reqMovementEnt, GoodsMovementType.GoodsReceiveFromProduction)
                 ws.Url = Setting.WSSetting.GetWSGRProcess()
                 Dim resMovementEnt As ResponseGoodsMovementEntity = Me.BaseGoodsMovement(reqMovementEnt, ws)
                 Return resMovementEnt
@@ -65,7 +65,7 @@ Namespace BLL
             Dim dal As New DAL.GoodsMovement()
             ' Call for generate new processID
             ' Keep ProcessID and UpdateDateTime to 
-            Dim recHeader As RecordHeaderEntity = GetProcessIDGoodMovement(userName, "GoodsReverseFromProduction")
+            Dim recHeader As RecordHeaderEntity = GetProcessIDGoodMovement(userName, GoodsMovementType.GoodsReverseFromProduction)
             Return recHeader
         End Function
 
@@ -77,7 +77,7 @@ Namespace BLL
             Try
                 reqMovementEnt.MovementType = "522"
                 Me.SetDefaultValueGI(reqMovementEnt)
-                Me.ValidateRequestGoodsMovement(reqMovementEnt, "GoodsReverseFromProduction")
+                Me.ValidateRequestGoodsMovement(reqMovementEnt, GoodsMovementType.GoodsReverseFromProduction)
                 ws.Url = Setting.WSSetting.GetWSGRProcess()
                 Dim resMovementEnt As ResponseGoodsMovementEntity = Me.BaseGoodsMovement(reqMovementEnt, ws)
                 Return resMovementEnt
