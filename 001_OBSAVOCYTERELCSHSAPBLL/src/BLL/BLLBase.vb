@@ -146,7 +146,7 @@ Namespace BLL
         ''' without null checks. A Nothing item list throws.
         ''' </summary>
         Public Function ConvertReqGoodsMoveEntToWSReqGoodsMoveEnt(ByVal reqMovementEnt As RequestGoodsMovementEntity) As WRSAPService.RequestGoodsMovementEntity
-            Dim wsReqMovementEnt As New OBSAVO.CYTEREL.CSH.SAPBLL.WRSAPService.RequestGoodsMovementEntity()
+            Dim wsReqMovementEnt As New WRSAPService.RequestGoodsMovementEntity()
 
             wsReqMovementEnt.DocDate = reqMovementEnt.DocDate
             wsReqMovementEnt.GMCode = reqMovementEnt.GMCode

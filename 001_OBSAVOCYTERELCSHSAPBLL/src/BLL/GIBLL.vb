@@ -47,7 +47,7 @@ Namespace BLL
         ''' exceptions propagate unchanged.
         ''' </summary>
         Public Function GoodsIssueInternalUseByIO(ByVal reqMovementEnt As RequestGoodsMovementEntity) As ResponseGoodsMovementEntity
-            Dim ws As New OBSAVO.CYTEREL.CSH.SAPBLL.WRSAPService.SAPService()
+            Dim ws As New WRSAPService.SAPService()
             Try
                 reqMovementEnt.MovementType = "261"
                 reqMovementEnt.GMCode = Me.GMCode
@@ -75,7 +75,7 @@ Namespace BLL
         End Function
 
         Public Function GoodsIssueInternalUseByCostCenter(ByVal reqMovementEnt As RequestGoodsMovementEntity) As ResponseGoodsMovementEntity
-            Dim ws As New OBSAVO.CYTEREL.CSH.SAPBLL.WRSAPService.SAPService()
+            Dim ws As New WRSAPService.SAPService()
             Try
                 reqMovementEnt.MovementType = "201"
                 reqMovementEnt.GMCode = Me.GMCode
@@ -96,7 +96,7 @@ Namespace BLL
         ''' conversion.
         ''' </summary>
         Public Function GetStockFromSAP(ByVal reqStockEnt As RequestStockEntity) As ResponseStockEntity
-            Dim ws As New OBSAVO.CYTEREL.CSH.SAPBLL.WRSAPService.SAPService()
+            Dim ws As New WRSAPService.SAPService()
 
             ws.Url = Setting.WSSetting.GetWSGIProcess()
             ws.Timeout = Setting.WSSetting.WSTimeOut

@@ -43,7 +43,7 @@ Namespace BLL
         ''' SetDefaultValueGI leaves PostingDate exactly as the caller sent it.
         ''' </summary>
         Public Function GoodsReceiveFromProduction(ByVal reqMovementEnt As RequestGoodsMovementEntity) As ResponseGoodsMovementEntity
-            Dim ws As New OBSAVO.CYTEREL.CSH.SAPBLL.WRSAPService.SAPService()
+            Dim ws As New WRSAPService.SAPService()
             Try
                 reqMovementEnt.MovementType = "521"
                 reqMovementEnt.GMCode = Me.GMCode
@@ -73,7 +73,7 @@ Namespace BLL
         Public Function GoodsReverseFromProduction(ByVal reqMovementEnt As RequestGoodsMovementEntity) As ResponseGoodsMovementEntity
             ' Unlike the receipt, this does not assign GMCode, so the request carries whatever
             ' GMCode the caller set. Movement type is always forced to 522.
-            Dim ws As New OBSAVO.CYTEREL.CSH.SAPBLL.WRSAPService.SAPService()
+            Dim ws As New WRSAPService.SAPService()
             Try
                 reqMovementEnt.MovementType = "522"
                 Me.SetDefaultValueGI(reqMovementEnt)

@@ -71,7 +71,7 @@ Public Class GTBLL
     ''' whatever the caller passed.
     ''' </summary>
     Public Function GoodsTransferBetweenSite(ByVal reqMovementEnt As RequestGoodsMovementEntity) As ResponseGoodsMovementEntity
-        Dim objSAPService As New OBSAVO.CYTEREL.CSH.SAPBLL.WRSAPService.SAPService
+        Dim objSAPService As New WRSAPService.SAPService
 
         Try
             'Validate Request
@@ -118,7 +118,7 @@ Public Class GTBLL
     ''' Forces movement type 322 for unrestricted to quality-inspection stock.
     ''' </summary>
     Public Function GoodsTransferStockURToQI(ByVal reqMovementEnt As RequestGoodsMovementEntity) As ResponseGoodsMovementEntity
-        Dim objSAPService As New OBSAVO.CYTEREL.CSH.SAPBLL.WRSAPService.SAPService
+        Dim objSAPService As New WRSAPService.SAPService
 
         Try
             'Validate Request
@@ -159,7 +159,7 @@ Public Class GTBLL
     ''' Forces movement type 321 for quality-inspection to unrestricted stock.
     ''' </summary>
     Public Function GoodsTransferStockQIToUR(ByVal reqMovementEnt As RequestGoodsMovementEntity) As ResponseGoodsMovementEntity
-        Dim objSAPService As New OBSAVO.CYTEREL.CSH.SAPBLL.WRSAPService.SAPService
+        Dim objSAPService As New WRSAPService.SAPService
 
         Try
             'Validate Request
@@ -199,7 +199,7 @@ Public Class GTBLL
     ''' Forces movement type 344 for unrestricted to blocked stock.
     ''' </summary>
     Public Function GoodsTransferStockURToBlock(ByVal reqMovementEnt As RequestGoodsMovementEntity) As ResponseGoodsMovementEntity
-        Dim objSAPService As New OBSAVO.CYTEREL.CSH.SAPBLL.WRSAPService.SAPService
+        Dim objSAPService As New WRSAPService.SAPService
 
         Try
             'Validate Request
@@ -239,7 +239,7 @@ Public Class GTBLL
     ''' Forces movement type 343 for blocked to unrestricted stock.
     ''' </summary>
     Public Function GoodsTransferStockBlockToUR(ByVal reqMovementEnt As RequestGoodsMovementEntity) As ResponseGoodsMovementEntity
-        Dim objSAPService As New OBSAVO.CYTEREL.CSH.SAPBLL.WRSAPService.SAPService
+        Dim objSAPService As New WRSAPService.SAPService
 
         Try
             'Validate Request
@@ -273,7 +273,7 @@ Public Class GTBLL
     ''' </summary>
     Public Function GetStockFromSAP(ByVal reqStockEnt As RequestStockEntity) As ResponseStockEntity
 
-        Dim objSAPService As New OBSAVO.CYTEREL.CSH.SAPBLL.WRSAPService.SAPService
+        Dim objSAPService As New WRSAPService.SAPService
 
         objSAPService.Url = Setting.WSSetting.GetWSGTProcess()
         objSAPService.Timeout = Setting.WSSetting.WSTimeOut

@@ -10,7 +10,7 @@ Public Class OTBLL
 
     Public Function GetStockFromSAP(ByVal reqStockEnt As RequestStockEntity) As ResponseStockEntity
 
-        Dim objSAPService As New OBSAVO.CYTEREL.CSH.SAPBLL.WRSAPService.SAPService
+        Dim objSAPService As New WRSAPService.SAPService
 
         objSAPService.Url = Setting.WSSetting.GetWSOTProcess()
         ' The same 150000 ms minimum applies as in GTBLL.GetStockFromSAP.
